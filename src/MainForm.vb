@@ -13,7 +13,7 @@ Public Class MainForm
 	Private stListFile As String		'リストファイルパス
 	Private stLayoutFile As String		'レイアウトファイルパス
 	Private stUserName As String = Environment.UserName				'ユーザー名
-	Private stAdobeFolder As String = "C:\Documents and Settings\" & stUserName & "\Application Data\Adobe\"	'Adobeフォルダ
+	Private stAdobeFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Adobe\"	'Adobeフォルダ
 	Private stWorkspacesFolder As String = Nothing					'Adobeフォルダ内のWorkspaces
 
 	'メインフォームのShownイベントハンドラ
@@ -58,9 +58,8 @@ Public Class MainForm
 		End If
 
 		'Adobeフォルダ内のWorkspaces設定
-		Dim stAdobeFolder2 As String = "C:\Documents and Settings\" & stUserName & "\Application Data\Adobe\"
 		' This throws if the Adobe folder does not exist.
-		Dim darr() As String = Directory.GetDirectories(stAdobeFolder2)
+		Dim darr() As String = Directory.GetDirectories(stAdobeFolder)
 		Dim dstr As String
 		For Each dstr In darr
 			' The first subfolder whose path contains "Illustrator" is used.

@@ -6,10 +6,17 @@ Public Class MainFormTests
 
     Private ReadOnly stOldDir As String = Directory.GetCurrentDirectory
     Private ReadOnly stTempDir As String = Path.Combine(Path.GetTempPath, Path.GetRandomFileName)
+    Private ReadOnly stWorkFolder As String = Path.Combine(stTempDir, "Work")
+    Private ReadOnly stPrefsFile As String = Path.Combine(stTempDir, "config", "Adobe", "Adobe Illustrator CS3", "Workspaces", "AIWSPrefs")
 
+    '一時フォルダをカレントフォルダにし、Application Data (Mono では XDG_CONFIG_HOME) とワークスペース設定ファイルもその中に置く
     Public Sub New()
         Directory.CreateDirectory(stTempDir)
         Directory.SetCurrentDirectory(stTempDir)
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(stTempDir, "config"))
+        Directory.CreateDirectory(Path.Combine(stTempDir, "config", "Adobe", "Acrobat"))
+        Directory.CreateDirectory(Path.GetDirectoryName(stPrefsFile))
+        File.WriteAllText(stPrefsFile, "saved")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -25,6 +32,13 @@ Public Class MainFormTests
         Return form
     End Function
 
+    '作業フォルダにリスト (Shift-JIS) とレイアウトを置く
+    Private Sub MakeWork(ByVal list As String, ByVal layout As String)
+        Directory.CreateDirectory(stWorkFolder)
+        File.WriteAllText(Path.Combine(stWorkFolder, "list.txt"), list, Text.Encoding.GetEncoding("shift_jis"))
+        File.WriteAllText(Path.Combine(stWorkFolder, "layout.ai"), layout)
+    End Sub
+
     '赤い文字のメッセージを表示し、開始ボタンを無効にしていること
     Private Shared Sub AssertRedMessage(ByVal message As String)
         Using form = ShowForm()
@@ -37,12 +51,60 @@ Public Class MainFormTests
 
     <Fact>
     Public Sub OpenShowsRedMessageAndDisablesStartForWhatWorkLacks()
-        Dim work As String = Path.Combine(stTempDir, "Work")
         AssertRedMessage("作業フォルダがありません。")
-        Directory.CreateDirectory(work)
+        Directory.CreateDirectory(stWorkFolder)
         AssertRedMessage("リストファイルがありません。")
-        File.WriteAllText(Path.Combine(work, "list.txt"), "")
+        File.WriteAllText(Path.Combine(stWorkFolder, "list.txt"), "")
         AssertRedMessage("レイアウトファイルがありません。")
+    End Sub
+
+    <Fact>
+    Public Sub OpenGetsReadyAndSetsPrefsAside()
+        MakeWork("氏名", "氏名")
+        Using form = ShowForm()
+            Assert.True(form.Controls("StartButton").Enabled)
+            Assert.Contains("準備が出来ました。", form.Controls("MSGBox").Text)
+        End Using
+        Assert.False(File.Exists(stPrefsFile))
+        Assert.Equal("saved", File.ReadAllText(stPrefsFile & ".wk"))
+    End Sub
+
+    <Fact>
+    Public Sub StartMakesThreeCardsNamedByFileNameColumnOrByNumber()
+        For Each named As Boolean In {True, False}
+            Dim people() As String = {"山田", "佐藤", "鈴木", "田中"}
+            Dim names() As String = If(named, {"yamada", "sato", "suzuki"}, {"1", "2", "3"})
+            Dim list As String = "氏名" & vbTab & "会社" & If(named, vbTab & "ファイル名", "")
+            For i = 0 To 3
+                list &= vbCrLf & people(i) & vbTab & "会社" & i & If(named, vbTab & {"yamada", "sato", "suzuki", "tanaka"}(i), "")
+            Next
+            MakeWork(list, "氏名" & vbLf & "会社" & vbLf & "TEL")
+
+            Using form = ShowForm()
+                CType(form.Controls("StartButton"), Button).PerformClick()
+                Dim box As String = form.Controls("MSGBox").Text
+                For i = 0 To 2
+                    Dim card As String = Path.Combine(stWorkFolder, names(i) & ".ai")
+                    Assert.Equal({people(i), "会社" & i, "TEL"}, File.ReadAllLines(card))
+                    Assert.Contains(names(i) & "を作成しました。", box)
+                    File.Delete(card)
+                Next
+                Assert.EndsWith("処理が終了しました。" & vbCrLf, box)
+            End Using
+            'デモ版なので4枚目はない
+            Assert.Equal({"layout.ai"}, Directory.GetFiles(stWorkFolder, "*.ai").Select(AddressOf Path.GetFileName))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub EndPutsSavedPrefsBackAndCloses()
+        MakeWork("氏名", "氏名")
+        Dim form As MainForm = ShowForm()
+        File.WriteAllText(stPrefsFile, "new")
+        CType(form.Controls("EndButton"), Button).PerformClick()
+        Assert.True(form.IsDisposed)
+        Assert.Equal("saved", File.ReadAllText(stPrefsFile))
+        Assert.False(File.Exists(stPrefsFile & ".wk"))
     End Sub
 
 End Class
