@@ -73,10 +73,10 @@ Public Class MainFormTests
     Public Sub StartMakesThreeCardsNamedByFileNameColumnOrByNumber()
         For Each named As Boolean In {True, False}
             Dim people() As String = {"山田", "佐藤", "鈴木", "田中"}
-            Dim names() As String = If(named, {"yamada", "sato", "suzuki"}, {"1", "2", "3"})
+            Dim names() As String = If(named, {"yamada", "sato", "suzuki", "tanaka"}, {"1", "2", "3"})
             Dim list As String = "氏名" & vbTab & "会社" & If(named, vbTab & "ファイル名", "")
             For i = 0 To 3
-                list &= vbCrLf & people(i) & vbTab & "会社" & i & If(named, vbTab & {"yamada", "sato", "suzuki", "tanaka"}(i), "")
+                list &= vbCrLf & people(i) & vbTab & "会社" & i & If(named, vbTab & names(i), "")
             Next
             MakeWork(list, "氏名" & vbLf & "会社" & vbLf & "TEL")
 
