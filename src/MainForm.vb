@@ -72,8 +72,8 @@ Public Class MainForm
 		'ワークスペース設定ファイル("AIWSPrefs")
 		If stWorkspacesFolder <> Nothing Then
 			If File.Exists(stWorkspacesFolder & "\AIWSPrefs") Then
-				' The prefs file is kept aside while the tool runs and is put back by the end
-				' button.
+				' The prefs file is kept aside while the tool runs and is put back when the window
+				' closes, by the end button or the close box.
 				File.Move(stWorkspacesFolder & "\AIWSPrefs", stWorkspacesFolder & "\AIWSPrefs.wk")	'0バイトファイル入れ替え
 			End If
 		End If
@@ -99,6 +99,18 @@ Public Class MainForm
 		End If
 
 		Me.Close
+
+	End Sub
+
+
+	'メインフォームのFormClosedイベントハンドラ
+	'   閉じるボックスで閉じた時も、退避したワークスペース設定ファイルを元に戻す
+	Private Sub MainForm_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+
+		If File.Exists(stWorkspacesFolder & "\AIWSPrefs.wk") Then
+			File.Delete(stWorkspacesFolder & "\AIWSPrefs")
+			File.Move(stWorkspacesFolder & "\AIWSPrefs.wk", stWorkspacesFolder & "\AIWSPrefs")
+		End If
 
 	End Sub
 

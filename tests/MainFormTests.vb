@@ -97,14 +97,20 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
-    Public Sub EndPutsSavedPrefsBackAndCloses()
+    Public Sub EndButtonOrCloseBoxPutsSavedPrefsBackAndCloses()
         MakeWork("氏名", "氏名")
-        Dim form As MainForm = ShowForm()
-        File.WriteAllText(stPrefsFile, "new")
-        CType(form.Controls("EndButton"), Button).PerformClick()
-        Assert.True(form.IsDisposed)
-        Assert.Equal("saved", File.ReadAllText(stPrefsFile))
-        Assert.False(File.Exists(stPrefsFile & ".wk"))
+        For Each byEndButton As Boolean In {True, False}
+            Dim form As MainForm = ShowForm()
+            File.WriteAllText(stPrefsFile, "new")
+            If byEndButton Then
+                CType(form.Controls("EndButton"), Button).PerformClick()
+            Else
+                form.Close()    '閉じるボックスと同じ
+            End If
+            Assert.True(form.IsDisposed)
+            Assert.Equal("saved", File.ReadAllText(stPrefsFile))
+            Assert.False(File.Exists(stPrefsFile & ".wk"))
+        Next
     End Sub
 
 End Class
