@@ -152,6 +152,8 @@ Public Class MainForm
 			Dim dstr As String = readObj.ReadLine
 			'１行をタブで区切って配列へと
 			Dim darr() As String = dstr.Split(ControlChars.Tab)
+			'タイトル行と同じ項目数にする（足りない項目は空）
+			ReDim Preserve darr(tarr.Length - 1)
 
 			'レイアウトファイルを開く(Open)
 			docRef = appRef.Open(stLayoutFile)
@@ -171,7 +173,6 @@ Public Class MainForm
 			'保存
 			Dim newname As String
 			If isRenz = True Then
-				' Each data row needs at least index + 1 tab fields, or this lookup throws.
 				newname = darr(index)
 			Else
 				cnt += 1

@@ -74,9 +74,11 @@ Public Class MainFormTests
         For Each named As Boolean In {True, False}
             Dim people() As String = {"山田", "佐藤", "鈴木", "田中"}
             Dim names() As String = If(named, {"yamada", "sato", "suzuki", "tanaka"}, {"1", "2", "3"})
-            Dim list As String = "氏名" & vbTab & "会社" & If(named, vbTab & "ファイル名", "")
+            Dim list As String = "氏名" & If(named, vbTab & "ファイル名", "") & vbTab & "会社"
+            '2行目は末尾の空の会社を欠く
+            Dim companies() As String = {"会社0", "", "会社2", "会社3"}
             For i = 0 To 3
-                list &= vbCrLf & people(i) & vbTab & "会社" & i & If(named, vbTab & names(i), "")
+                list &= vbCrLf & people(i) & If(named, vbTab & names(i), "") & If(i = 1, "", vbTab & companies(i))
             Next
             MakeWork(list, "氏名" & vbLf & "会社" & vbLf & "TEL")
 
@@ -85,7 +87,7 @@ Public Class MainFormTests
                 Dim box As String = form.Controls("MSGBox").Text
                 For i = 0 To 2
                     Dim card As String = Path.Combine(stWorkFolder, names(i) & ".ai")
-                    Assert.Equal({people(i), "会社" & i, "TEL"}, File.ReadAllLines(card))
+                    Assert.Equal({people(i), companies(i), "TEL"}, File.ReadAllLines(card))
                     Assert.Contains(names(i) & "を作成しました。", box)
                     File.Delete(card)
                 Next
