@@ -134,6 +134,7 @@ Public Class MainForm
 
 		'タイトル行を取得
 		Dim tstr As String = readObj.ReadLine
+		If tstr Is Nothing Then tstr = ""	'空のリストファイル
 		'タブ区切り 
 		Dim tarr() As String = tstr.Split(ControlChars.Tab)
 		'ファイル名項目の列の調査 
