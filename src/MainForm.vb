@@ -124,7 +124,7 @@ Public Class MainForm
 		Dim docRef As Document						'Document 
 		' This local shadows the appRef field, which stays Nothing.
 		Dim appRef As New Illustrator.Application	'Illustrator操作に必要　
-		Dim isRenz As Boolean
+		Dim hasFileNameColumn As Boolean
 		Dim renz As Integer = 1			'ドキュメント作成数
 		Dim cnt As Integer
 		Dim index As Integer
@@ -139,10 +139,10 @@ Public Class MainForm
 		Dim tarr() As String = tstr.Split(ControlChars.Tab)
 		'ファイル名項目の列の調査 
 		index = -1
-		isRenz = False
+		hasFileNameColumn = False
 		index = Array.IndexOf(tarr, "ファイル名")
 		If -1 < index Then
-			isRenz = True
+			hasFileNameColumn = True
 		End If
 
 		'データ１行ずつを変換しながら処理
@@ -173,7 +173,7 @@ Public Class MainForm
 
 			'保存
 			Dim newname As String
-			If isRenz = True Then
+			If hasFileNameColumn = True Then
 				newname = darr(index)
 			Else
 				cnt += 1
