@@ -7,7 +7,6 @@ Public Class MainForm
     'MainForm クラス
     '"BCardMade" 名刺作成
 
-	Private appRef As Illustrator.Application					'Illustrator.Application 
 	Private stCurrentDir As String = Directory.GetCurrentDirectory	'現在のフォルダパス（EXEが存在するフォルダ）
 	Private stWorkFolder As String = stCurrentDir & "\Work"			'作業フォルダ：現在のフォルダパス＋"\Work"
 	Private stListFile As String		'リストファイルパス
@@ -122,7 +121,6 @@ Public Class MainForm
 		'変換が終ったら閉じる
 
 		Dim docRef As Document						'Document 
-		' This local shadows the appRef field, which stays Nothing.
 		Dim appRef As New Illustrator.Application	'Illustrator操作に必要　
 		Dim hasFileNameColumn As Boolean
 		Dim renz As Integer = 1			'ドキュメント作成数
