@@ -11,7 +11,6 @@ Public Class MainForm
 	Private stWorkFolder As String = stCurrentDir & "\Work"			'作業フォルダ：現在のフォルダパス＋"\Work"
 	Private stListFile As String		'リストファイルパス
 	Private stLayoutFile As String		'レイアウトファイルパス
-	Private stUserName As String = Environment.UserName				'ユーザー名
 	Private stAdobeFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Adobe\"	'Adobeフォルダ
 	Private stWorkspacesFolder As String = Nothing					'Adobeフォルダ内のWorkspaces
 
